@@ -1,4 +1,4 @@
-Imports RPlatnikMacros.R2PAPI
+Imports RPlatnikAPI.R2PAPI
 
 Namespace RPlatnikMacros
 Public Class Macros
