@@ -75,11 +75,11 @@ Friend NotInheritable Class R2PAPI
     End Function
 
     ''' <summary>
-    ''' KeyValues is typed Object, so it marshals as a COM VARIANT by default. The explicit Ansi
+    ''' KeyValues is typed Object and marshals as a COM VARIANT (Mono needs the MarshalAs). The explicit Ansi
     ''' and StdCall settings match what the other imports get implicitly.
     ''' </summary>
     <DllImport(path, EntryPoint:="TableLocate", CharSet:=CharSet.Ansi, CallingConvention:=CallingConvention.StdCall)> _
-    Public Shared Function TableLocate(ByVal Handle As Int32, ByVal KeyFields As String, ByVal KeyValues As Object, Optional ByVal Ref As Boolean = False) As Boolean
+    Public Shared Function TableLocate(ByVal Handle As Int32, ByVal KeyFields As String, <MarshalAs(UnmanagedType.Struct)> ByVal KeyValues As Object, Optional ByVal Ref As Boolean = False) As Boolean
     End Function
     <DllImport(path)> Public Shared Function TableRecNo(ByVal Handle As Int32) As Int32
     End Function

@@ -91,12 +91,12 @@ namespace RPlatnikAPI
         TableEOF(int Handle);
 
         /// <summary>
-        /// KeyValues is an object with no MarshalAs, so it is passed as a COM VARIANT. Pass a value
+        /// KeyValues is an object marshalled as a COM VARIANT (Mono needs the MarshalAs). Pass a value
         /// that converts to one, such as a number, string or date.
         /// </summary>
         [DllImport(path, CallingConvention = CallingConvention.StdCall, CharSet = CharSet.Ansi)]
         public extern static bool
-        TableLocate(int Handle, String KeyFields, Object KeyValues, bool Ref = false);
+        TableLocate(int Handle, String KeyFields, [MarshalAs(UnmanagedType.Struct)] Object KeyValues, bool Ref = false);
 
         [DllImport(path)]
         public extern static
