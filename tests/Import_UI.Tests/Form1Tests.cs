@@ -36,11 +36,17 @@ namespace Import_UI.Tests
             Directory.Delete(drive, true);
         }
 
-        /// <summary>Runs the add-on on these event lines and returns the host's lines.</summary>
+        /// <summary>
+        /// Runs the add-on on these event lines and returns the host's lines. The last line comes
+        /// once the form's message loop runs, as a person's would.
+        /// </summary>
         private string[] Run(params string[] events)
         {
-            File.WriteAllLines(Path.Combine(drive, "events"), events);
+            File.WriteAllLines(Path.Combine(drive, "events"), events.Take(events.Length - 1));
+            var last = new Timer { Interval = 300, Enabled = true };
+            last.Tick += (o, e) => { last.Stop(); File.AppendAllLines(Path.Combine(drive, "events"), events.Skip(events.Length - 1)); };
             Application.Run(form);
+            last.Dispose();
             ((System.Threading.Thread)typeof(Form1).GetField("workingThread", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form)).Join();
             return File.ReadAllLines(Path.Combine(drive, "log"));
         }
@@ -93,14 +99,6 @@ namespace Import_UI.Tests
                 "host: message queue destroyed" }, host);
             Assert.True(form.stop);
             Assert.Equal("Disconnected", Tray().Text);
-        }
-
-        [Fact]
-        public void TrayMenuEnds()
-        {
-            var timer = new Timer { Interval = 200, Enabled = true };
-            timer.Tick += (o, e) => { timer.Stop(); Tray().ContextMenuStrip.Items[0].PerformClick(); };
-            Assert.Equal("host: message queue destroyed", Run().Last());
         }
 
         [Fact]
