@@ -734,16 +734,18 @@ void GetECP(int Day) { ecp_day = Day; }
 
 void SetKPDay(int Mode, int Day, int What, int Value)
 {
-    sqlite3_stmt *st = prep("DELETE FROM [DNI KARTY PRACY] WHERE X_I_KARTY=?1 AND DZIEN=?2 AND TRYB=?3 AND CO=?4");
-    for (int k = 0; k < 2; k++) {
+    static const char *sql[] = {
+        "DELETE FROM [DNI KARTY PRACY] WHERE X_I_KARTY=?1 AND DZIEN=?2 AND TRYB=?3 AND CO=?4",
+        "INSERT INTO [DNI KARTY PRACY] (X_I_KARTY, DZIEN, TRYB, CO, WARTOSC) VALUES (?1,?2,?3,?4,?5)"};
+    for (int k = 0; k < 2; k++) { /* replace the day's value */
+        sqlite3_stmt *st = prep("%s", sql[k]);
         sqlite3_bind_int64(st, 1, card);
         sqlite3_bind_int(st, 2, Day);
         sqlite3_bind_int(st, 3, Mode);
         sqlite3_bind_int(st, 4, What);
-        sqlite3_bind_int(st, 5, Value);
+        if (k) sqlite3_bind_int(st, 5, Value);
         sqlite3_step(st);
         sqlite3_finalize(st);
-        if (!k) st = prep("INSERT INTO [DNI KARTY PRACY] (X_I_KARTY, DZIEN, TRYB, CO, WARTOSC) VALUES (?1,?2,?3,?4,?5)");
     }
 }
 
