@@ -48,6 +48,8 @@ namespace Import_UI.Tests
             Application.Run(form);
             last.Dispose();
             ((System.Threading.Thread)typeof(Form1).GetField("workingThread", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form)).Join();
+            // The worker's Application.Exit may leave its quit message queued here; drop it so the next test's Run is not ended by it.
+            Application.DoEvents();
             return File.ReadAllLines(Path.Combine(drive, "log"));
         }
 
@@ -126,17 +128,20 @@ namespace Import_UI.Tests
                 "R;UZ/7/2027;1250;2001;",
                 "R;UZ/7/2027;1250;2002;",
                 "R;UZ/7/2027;100;1001;",
+                "R;UZ/7/2027;sto;2006;",
                 "U;99;05-01-2027;07-01-2027;31-03-2027;UZ/9/2027;Nikt;100;",
                 "U;04;05-01-2027;07-01-2027;31-03-2027;UZ/1/2026;Powtórka;999;",
                 "R;UZ/1/2026;500;2004;",
                 "U;05;05-01-2027;07-01-2027;31-13-2027;UZ/10/2027;Zła data;100;",
+                "R;UZ/10/2027;100;2005;",
                 "U;05;05-01-2027;07-01-2027;31-03-2027;UZ/8/2027;Sprzątanie;800;",
                 "R;UZ/8/2027;800;2003;"), "3 frmImportZlecen OKBtn", "9000");
-            Assert.Equal(12, host.Length);
-            Assert.Equal("host: message box 3: Brak takiego identyfikatora", host[6]);
-            Assert.Matches("^host: message box 3: .*31-13-2027", host[7]);
+            Assert.Equal(13, host.Length);
+            Assert.Equal("host: message box 3: " + Assert.Throws<FormatException>(() => Convert.ToDouble("sto")).Message, host[6]);
+            Assert.Equal("host: message box 3: Brak takiego identyfikatora", host[7]);
+            Assert.Matches("^host: message box 3: .*31-13-2027", host[8]);
             Assert.Equal(new[] { "host: message box 1: Import wykonany", "host: table UMOWY ZLECENIA refreshed", "host: form frmImportZlecen closed" },
-                         host.Skip(8).Take(3));
+                         host.Skip(9).Take(3));
             Assert.Equal("04:UZ/1/2026 04:UZ/7/2027 05:UZ/8/2027 1001>1 2001>2 2002>2 2004>1 2003>3", Tables());
         }
 
