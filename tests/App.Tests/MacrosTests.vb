@@ -105,12 +105,27 @@ Public Class MacrosTests
     End Sub
 
     <Fact>
+    Public Sub RequestWithoutLeaveType()
+        Using main As New RPlatnikMacros.MainForm, boxes As New Boxes
+            main.Show()
+            Boxes.Find(main, "edPath").Text = dir
+            Boxes.Find(main, "cbRodzajUrlopu").Text = ""
+            Assert.Equal("Nieprawidłowy rodzaj urlopu", boxes.Click(main, "btnInsertWniosek"))
+            Assert.Equal("Nieprawidłowy rodzaj urlopu", boxes.Click(main, "btnDeleteWniosek"))
+            Assert.Equal("Nieprawidłowy rodzaj urlopu", boxes.Click(main, "btnAcceptWniosek"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRequestErrors()
         Locate04()
         rp.InsertWniosek(#3/1/2027#, #3/5/2027#, 0, sb)
+        rp.InsertWniosek(#3/8/2027#, #3/12/2027#, 0, sb)
         rp.InsertWniosek(#12/28/2026#, #1/5/2027#, 0, sb)
         Assert.False(rp.ZmienWniosek(0, #3/2/2027#, #3/5/2027#, 0, sb))
         Assert.StartsWith("Nie znaleziono rekordu", sb.ToString)
+        Assert.False(rp.ZmienWniosek(0, #3/1/2027#, #3/12/2027#, 0, sb))
+        Assert.Equal("Podany okres nie pokrywa się o okresem wniosku", sb.ToString)
         Assert.False(rp.ZmienWniosek(0, #12/28/2026#, #1/4/2027#, 0, sb))
         Assert.Equal("Podany okres nie pokrywa się o okresem wniosku", sb.ToString)
         Assert.False(rp.ZmienWniosek(0, #12/28/2026#, #1/5/2027#, 2, sb))

@@ -133,9 +133,12 @@ namespace RPlatnikAPI.Tests
         {
             Locate04();
             rp.InsertWniosek(new DateTime(2027, 3, 1), new DateTime(2027, 3, 5), 0, sb);
+            rp.InsertWniosek(new DateTime(2027, 3, 8), new DateTime(2027, 3, 12), 0, sb);
             rp.InsertWniosek(new DateTime(2026, 12, 28), new DateTime(2027, 1, 5), 0, sb);
             Assert.False(rp.ZmienWniosek(0, new DateTime(2027, 3, 2), new DateTime(2027, 3, 5), 0, sb));
             Assert.StartsWith("Nie znaleziono rekordu", sb.ToString());
+            Assert.False(rp.ZmienWniosek(0, new DateTime(2027, 3, 1), new DateTime(2027, 3, 12), 0, sb));
+            Assert.Equal("Podany okres nie pokrywa się o okresem wniosku", sb.ToString());
             Assert.False(rp.ZmienWniosek(0, new DateTime(2027, 3, 1), new DateTime(2027, 3, 4), 0, sb));
             Assert.Equal("Podany okres nie pokrywa się o okresem wniosku", sb.ToString());
             Assert.False(rp.ZmienWniosek(0, new DateTime(2026, 12, 28), new DateTime(2027, 1, 4), 0, sb));

@@ -245,7 +245,8 @@ namespace RPlatnikAPI
             DataDo2 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Do");
             Status2 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "STATUS");
             // When the located row ends before DataDo, the request is treated as continuing in the
-            // next row. The two rows are checked together and changed together.
+            // next row, which must start the day after the located row ends. The two rows are
+            // checked together and changed together.
             if ((DataDo2 < DataDo) && (R2PAPI.TableEOF(KartaUrlopowaT) == false))
             {
                 R2PAPI.TableNext(KartaUrlopowaT);
@@ -255,7 +256,7 @@ namespace RPlatnikAPI
                 Status3 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "STATUS");
                 // Step back so the cursor is again on the first row before any edit or delete.
                 R2PAPI.TablePrior(KartaUrlopowaT);
-                if (DataDo1 != DataDo)
+                if ((DataOd1 != DataDo2.AddDays(1)) || (DataDo1 != DataDo))
                 {
                     komunikat.Append("Podany okres nie pokrywa się o okresem wniosku");
                     return false;

@@ -107,8 +107,14 @@ namespace RPlatnikAPI
 				return;
 			}
 			// The leave type is the first character of the combo text minus '0', e.g. "3 - urlop
-			// dodatkowy" gives 3. Empty text throws here, and a non-digit first character gives a
+			// dodatkowy" gives 3. Empty text is refused, and a non-digit first character gives a
 			// value outside 0–3.
+			if (cbRodzajUrlopu.Text == "")
+			{
+				MessageBox.Show("Nieprawidłowy rodzaj urlopu");
+				rp.FinalizeAll();
+				return;
+			}
 			if (rp.InsertWniosek(edOd.Value, edDo.Value, cbRodzajUrlopu.Text[0] - '0', sb) == false)
 			{
 				MessageBox.Show(sb.ToString());
@@ -135,6 +141,12 @@ namespace RPlatnikAPI
 				return;
 			}
 			// Mode 0 deletes the request that begins on the Od date and ends on the Do date.
+			if (cbRodzajUrlopu.Text == "")
+			{
+				MessageBox.Show("Nieprawidłowy rodzaj urlopu");
+				rp.FinalizeAll();
+				return;
+			}
 			if (rp.ZmienWniosek(0, edOd.Value, edDo.Value, cbRodzajUrlopu.Text[0] - '0', sb) == false)
 			{
 				MessageBox.Show(sb.ToString());
@@ -161,6 +173,12 @@ namespace RPlatnikAPI
 				return;
 			}
 			// Mode 1 approves. There is no button here for rejection (mode 2).
+			if (cbRodzajUrlopu.Text == "")
+			{
+				MessageBox.Show("Nieprawidłowy rodzaj urlopu");
+				rp.FinalizeAll();
+				return;
+			}
 			if (rp.ZmienWniosek(1, edOd.Value, edDo.Value, cbRodzajUrlopu.Text[0] - '0', sb) == false)
 			{
 				MessageBox.Show(sb.ToString());

@@ -163,7 +163,7 @@ namespace RPlatnikAPI
 
         [DllImport(path)]
         public extern static bool
-        GetTableFieldName(int Handle, String DisplName, String Value);
+        GetTableFieldName(int Handle, String DisplName, StringBuilder Value);
 
         /// <summary>
         /// Private use only: the native side is given no length, so callers go through the public
@@ -232,7 +232,7 @@ namespace RPlatnikAPI
 
         [DllImport(path)]
         public extern static bool
-        GetTableFieldValues(int Handle, String Name, String Value);
+        GetTableFieldValues(int Handle, String Name, StringBuilder Value);
 
         [DllImport(path)]
         public extern static bool
@@ -300,7 +300,7 @@ namespace RPlatnikAPI
 
         [DllImport(path)]
         public extern static void
-        GetSQLDateFormat(String Value);
+        GetSQLDateFormat(StringBuilder Value);
 
         [DllImport(path)]
         public extern static void

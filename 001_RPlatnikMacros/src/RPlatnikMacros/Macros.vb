@@ -233,8 +233,8 @@ Public Class Macros
         End If
 
         ' DataDo must equal the end of the whole request: the first record's end, or the second's
-        ' for a two-part request.
-        If (Not wielowniosek And nDataDo <> DataDo) Or (wielowniosek And rdon <> DataDo) Then
+        ' for a two-part request, whose second record starts the day after the first one ends.
+        If (Not wielowniosek And nDataDo <> DataDo) Or (wielowniosek And (rdon <> DataDo Or rdodn <> nDataDo.AddDays(1))) Then
             Komunikat.Append("Podany okres nie pokrywa się o okresem wniosku")
             Return False
         End If

@@ -68,8 +68,14 @@ Public Class MainForm
 
         ' The leave type is the first character of the combo text, so "2 - urlop-opieka nad
         ' dzieckiem" gives 2. The combo accepts typed text, and text that is empty or does not
-        ' start with a digit makes CInt throw. Only single-digit codes can be passed.
-        If (Not rp.InsertWniosek(edOd.Value, edDo.Value, CInt(Strings.Left(cbRodzajUrlopu.Text, 1)), ErrorBuf)) Then
+        ' start with a digit is refused. Only single-digit codes can be passed.
+        Dim Rodzaj As Integer
+        If Not Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then
+            MessageBox.Show("Nieprawidłowy rodzaj urlopu")
+            rp.FinalizeAll()
+            Exit Sub
+        End If
+        If (Not rp.InsertWniosek(edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
             MessageBox.Show(ErrorBuf.ToString)
             rp.FinalizeAll()
         Else
@@ -95,7 +101,13 @@ Public Class MainForm
 
         ' The delete button passes 0 and the accept button passes 1. Otherwise the two handlers
         ' are identical.
-        If (Not rp.ZmienWniosek(0, edOd.Value, edDo.Value, CInt(Strings.Left(cbRodzajUrlopu.Text, 1)), ErrorBuf)) Then
+        Dim Rodzaj As Integer
+        If Not Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then
+            MessageBox.Show("Nieprawidłowy rodzaj urlopu")
+            rp.FinalizeAll()
+            Exit Sub
+        End If
+        If (Not rp.ZmienWniosek(0, edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
             MessageBox.Show(ErrorBuf.ToString)
             rp.FinalizeAll()
         Else
@@ -119,7 +131,13 @@ Public Class MainForm
             Exit Sub
         End If
 
-        If (Not rp.ZmienWniosek(1, edOd.Value, edDo.Value, CInt(Strings.Left(cbRodzajUrlopu.Text, 1)), ErrorBuf)) Then
+        Dim Rodzaj As Integer
+        If Not Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then
+            MessageBox.Show("Nieprawidłowy rodzaj urlopu")
+            rp.FinalizeAll()
+            Exit Sub
+        End If
+        If (Not rp.ZmienWniosek(1, edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
             MessageBox.Show(ErrorBuf.ToString)
             rp.FinalizeAll()
         Else
