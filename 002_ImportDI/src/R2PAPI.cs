@@ -137,7 +137,7 @@ namespace Import_DI {
 		// Dostęp do pól.
 
 		[DllImport(path)]
-		public static extern bool GetTableFieldName(int Handle, string DisplName, string Value);
+		public static extern bool GetTableFieldName(int Handle, string DisplName, StringBuilder Value);
 
 		/// <summary>
 		/// The native side fills the buffer, so the StringBuilder needs its Capacity set large
@@ -258,7 +258,7 @@ namespace Import_DI {
 		public static extern void GetDaneXConnectionString(StringBuilder Value);
 
 		[DllImport(path)]
-		public static extern void GetSQLDateFormat(string Value);
+		public static extern void GetSQLDateFormat(StringBuilder Value);
 
 		[DllImport(path)]
 		public static extern void GetUserIniString(string Section, string Ident, string DefaultValue, StringBuilder Value);
