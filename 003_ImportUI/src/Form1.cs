@@ -80,109 +80,119 @@ namespace Import_UI
                     while (sr.EndOfStream == false)
                     {
                         line = sr.ReadLine();
-                        if (line.IndexOf('U') == 0)
+                        // A line that fails (a bad tag or amount, a line too short for its fields)
+                        // shows the exception text and is skipped; the import goes on.
+                        try
                         {
-                            // A record is a type letter, one separator, then fields that each end
-                            // in ';'. A field with no trailing ';' is never read, so the rate
-                            // needs one too. Fields past the seventh are ignored.
-                            line = line.Remove(0, 2);
-                            // Parsed values are kept in form fields, so a line with fewer fields
-                            // keeps the values left by the previous line.
-                            for (n = 0; line.IndexOf(';') != -1; n++)
+                            if (line.IndexOf('U') == 0)
                             {
-                                k = line.IndexOf(';');
-                                line_part = line.Substring(0, k);
-                                line = line.Remove(0, k + 1);
-                                switch (n)
+                                // A record is a type letter, one separator, then fields that each end
+                                // in ';'. A field with no trailing ';' is never read, so the rate
+                                // needs one too. Fields past the seventh are ignored.
+                                line = line.Remove(0, 2);
+                                // Parsed values are kept in form fields, so a line with fewer fields
+                                // keeps the values left by the previous line.
+                                for (n = 0; line.IndexOf(';') != -1; n++)
                                 {
-                                    case 0: identyfikator = String.Copy(line_part); break;
-                                    case 1: data_umowy = String.Copy(line_part); break;
-                                    case 2: data_rozp = String.Copy(line_part); break;
-                                    case 3: data_zak = String.Copy(line_part); break;
-                                    case 4: numer = String.Copy(line_part); break;
-                                    case 5: opis = String.Copy(line_part); break;
-                                    case 6: stawka = String.Copy(line_part); break;
-                                }
-                            }
-                            // A contract is added only for a known employee and only when its
-                            // number is not yet in the table. Existing contracts are left
-                            // unchanged.
-                            if (R2PAPI.TableLocate(PracT, "Identyfikator", identyfikator, false))
-                            {
-                                R2PAPI.TableRefresh(UmZlecT, true, true);
-                                if (!R2PAPI.TableLocate(UmZlecT, "Numer", numer, false))
-                                {
-                                    // A bad date or amount shows the exception text and skips
-                                    // TablePost. Reading then continues with the next line.
-                                    try
+                                    k = line.IndexOf(';');
+                                    line_part = line.Substring(0, k);
+                                    line = line.Remove(0, k + 1);
+                                    switch (n)
                                     {
-                                        R2PAPI.TableInsert(UmZlecT);
-                                        R2PAPI.SetTableFieldAsString(UmZlecT, "Numer", numer);
-                                        // Dates must be exactly day-month-year with dashes, for
-                                        // example 05-03-2014.
-                                        dt = DateTime.ParseExact(data_umowy, "dd-MM-yyyy", null);
-                                        R2PAPI.SetTableFieldAsDate(UmZlecT, "Data_zawarcia_umowy", dt);
-                                        dt = DateTime.ParseExact(data_rozp, "dd-MM-yyyy", null);
-                                        R2PAPI.SetTableFieldAsDate(UmZlecT, "Data_rozpoczecia_pracy", dt);
-                                        dt = DateTime.ParseExact(data_zak, "dd-MM-yyyy", null);
-                                        R2PAPI.SetTableFieldAsDate(UmZlecT, "Data_zakonczenia_pracy", dt);
-                                        R2PAPI.SetTableFieldAsBoolean(UmZlecT, "Wg_kwoty", false);
-                                        d = Convert.ToDouble(stawka);
-                                        R2PAPI.SetTableFieldAsFloat(UmZlecT, "Kwota", d);
-                                        R2PAPI.SetTableFieldAsString(UmZlecT, "Tresc", opis);
-                                        R2PAPI.TablePost(UmZlecT);
-                                    }
-                                    catch (Exception e)
-                                    {
-                                        R2PAPI.MessageBox(3, e.Message);
+                                        case 0: identyfikator = String.Copy(line_part); break;
+                                        case 1: data_umowy = String.Copy(line_part); break;
+                                        case 2: data_rozp = String.Copy(line_part); break;
+                                        case 3: data_zak = String.Copy(line_part); break;
+                                        case 4: numer = String.Copy(line_part); break;
+                                        case 5: opis = String.Copy(line_part); break;
+                                        case 6: stawka = String.Copy(line_part); break;
                                     }
                                 }
+                                // A contract is added only for a known employee and only when its
+                                // number is not yet in the table. Existing contracts are left
+                                // unchanged.
+                                if (R2PAPI.TableLocate(PracT, "Identyfikator", identyfikator, false))
+                                {
+                                    R2PAPI.TableRefresh(UmZlecT, true, true);
+                                    if (!R2PAPI.TableLocate(UmZlecT, "Numer", numer, false))
+                                    {
+                                        // A bad date or amount shows the exception text and cancels
+                                        // the insert. Reading then continues with the next line.
+                                        try
+                                        {
+                                            R2PAPI.TableInsert(UmZlecT);
+                                            R2PAPI.SetTableFieldAsString(UmZlecT, "Numer", numer);
+                                            // Dates must be exactly day-month-year with dashes, for
+                                            // example 05-03-2014.
+                                            dt = DateTime.ParseExact(data_umowy, "dd-MM-yyyy", null);
+                                            R2PAPI.SetTableFieldAsDate(UmZlecT, "Data_zawarcia_umowy", dt);
+                                            dt = DateTime.ParseExact(data_rozp, "dd-MM-yyyy", null);
+                                            R2PAPI.SetTableFieldAsDate(UmZlecT, "Data_rozpoczecia_pracy", dt);
+                                            dt = DateTime.ParseExact(data_zak, "dd-MM-yyyy", null);
+                                            R2PAPI.SetTableFieldAsDate(UmZlecT, "Data_zakonczenia_pracy", dt);
+                                            R2PAPI.SetTableFieldAsBoolean(UmZlecT, "Wg_kwoty", false);
+                                            d = Convert.ToDouble(stawka);
+                                            R2PAPI.SetTableFieldAsFloat(UmZlecT, "Kwota", d);
+                                            R2PAPI.SetTableFieldAsString(UmZlecT, "Tresc", opis);
+                                            R2PAPI.TablePost(UmZlecT);
+                                        }
+                                        catch (Exception e)
+                                        {
+                                            R2PAPI.MessageBox(3, e.Message);
+                                            R2PAPI.TableCancel(UmZlecT);
+                                        }
+                                    }
+                                }
+                                else
+                                {
+                                    R2PAPI.MessageBox(3, "Brak takiego identyfikatora");
+                                }
                             }
-                            else
+                            else if (line.IndexOf('R') == 0)
                             {
-                                R2PAPI.MessageBox(3, "Brak takiego identyfikatora");
+                                line = line.Remove(0, 2);
+                                for (n = 0; line.IndexOf(';') != -1; n++)
+                                {
+                                    k = line.IndexOf(';');
+                                    line_part = line.Substring(0, k);
+                                    line = line.Remove(0, k + 1);
+                                    switch (n)
+                                    {
+                                        case 0: numer2 = String.Copy(line_part); break;
+                                        case 1: ile = String.Copy(line_part); break;
+                                        case 2: _tag = String.Copy(line_part); break;
+                                    }
+                                }
+                                // An instalment line is checked against the contract row the table
+                                // currently points at. That is the row just inserted or located by the
+                                // preceding U line, so instalment lines must follow their contract
+                                // line or they are skipped.
+                                R2PAPI.GetTableFieldAsString(UmZlecT, "Numer", pca);
+                                if (numer2.Equals(pca.ToString()))
+                                {
+                                    // An exception here skips the line, as below.
+                                    k = Convert.ToInt32(_tag);
+                                    // Duplicates are detected by Tag alone, across the whole
+                                    // instalment table.
+                                    if (!R2PAPI.TableLocate(RatyUmZlecT, "Tag", k, false))
+                                    {
+                                        R2PAPI.TableInsert(RatyUmZlecT);
+                                        d = Convert.ToDouble(ile);
+                                        R2PAPI.SetTableFieldAsFloat(RatyUmZlecT, "Ile", d);
+                                        R2PAPI.SetTableFieldAsInteger(RatyUmZlecT, "Tag", k);
+                                        R2PAPI.TablePost(RatyUmZlecT);
+                                    }
+                                }
                             }
                         }
-                        else if (line.IndexOf('R') == 0)
+                        catch (Exception e)
                         {
-                            line = line.Remove(0, 2);
-                            for (n = 0; line.IndexOf(';') != -1; n++)
-                            {
-                                k = line.IndexOf(';');
-                                line_part = line.Substring(0, k);
-                                line = line.Remove(0, k + 1);
-                                switch (n)
-                                {
-                                    case 0: numer2 = String.Copy(line_part); break;
-                                    case 1: ile = String.Copy(line_part); break;
-                                    case 2: _tag = String.Copy(line_part); break;
-                                }
-                            }
-                            // An instalment line is checked against the contract row the table
-                            // currently points at. That is the row just inserted or located by the
-                            // preceding U line, so instalment lines must follow their contract
-                            // line or they are skipped.
-                            R2PAPI.GetTableFieldAsString(UmZlecT, "Numer", pca);
-                            if (numer2.Equals(pca.ToString()))
-                            {
-                                // An exception here, or anywhere outside the inner try, stops the
-                                // whole import and is reported as a file that cannot be opened.
-                                k = Convert.ToInt32(_tag);
-                                // Duplicates are detected by Tag alone, across the whole
-                                // instalment table.
-                                if (!R2PAPI.TableLocate(RatyUmZlecT, "Tag", k, false))
-                                {
-                                    R2PAPI.TableInsert(RatyUmZlecT);
-                                    d = Convert.ToDouble(ile);
-                                    R2PAPI.SetTableFieldAsFloat(RatyUmZlecT, "Ile", d);
-                                    R2PAPI.SetTableFieldAsInteger(RatyUmZlecT, "Tag", k);
-                                    R2PAPI.TablePost(RatyUmZlecT);
-                                }
-                            }
+                            R2PAPI.MessageBox(3, e.Message);
+                            R2PAPI.TableCancel(RatyUmZlecT);
                         }
                     }
                 }
-                // Reached only when the whole file was read without an uncaught exception.
+                // Reached when the whole file was read.
                 R2PAPI.MessageBox(1, "Import wykonany");
                 R2PAPI.RefreshFormTable("UMOWY ZLECENIA");
             }

@@ -343,7 +343,7 @@ namespace Import_UI
         /// <param name="Value">Zwracany tekst</param>
         /// <returns>True, gdy operacja udana, w Value pojawi się tekst</returns>
         [DllImport(path)]
-        public static extern bool GetTableFieldName(int Handle, string DisplName, string Value);
+        public static extern bool GetTableFieldName(int Handle, string DisplName, StringBuilder Value);
 
         /// <summary>
         /// Zwraca wartość pola jako tekst
@@ -602,11 +602,11 @@ namespace Import_UI
 
 
         /// <summary>
-        /// The value is passed as a string, so it is marshaled one way only, into native code.
-        /// Anything the native side writes into it is not copied back to the caller.
+        /// The caller sizes the buffer, as for the connection strings above; the native side writes
+        /// the format into it.
         /// </summary>
         [DllImport(path)]
-        public static extern void GetSQLDateFormat(string Value);
+        public static extern void GetSQLDateFormat(StringBuilder Value);
 
 
         /// <summary>
