@@ -159,73 +159,80 @@ Public Class DanePersonalne
 
         'Nową bądź zmodyfikowaną wartość należy umieścić w odpowienim polu  rekordu przy pomocy jednej z funkcji SetTableFieldAsXXX, gdzie XXX należy zastąpić odpowiednim cyratem zależnie od ypu pola. Dla pola znakowego należy użyć funkcji SetTableFieldAsString, dla całkowitego  SetTableFieldAsInteger dla loginego SetTableFieldAsBoolean, dla daty i czasu SetTableFieldAsDate .
 
-        'Cb Plec
-        R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "Plec", cbPlec.SelectedIndex)
-        'Ed drugie imie
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Drugie_imie", edDrugie_imie.Text)
-        'Ed nazwisko rodowe
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Nazwisko_rodowe", edNazwisko_rodowe.Text)
-        'Ed imie ojca
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Imie_ojca", edImie_ojca.Text)
-        'Ed imie matki
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Imie_matki", edImie_matki.Text)
-        'Ed nazw. rodowe matki
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Nazwisko_rodowe_matki", edNazwisko_rodowe_matki.Text)
-        'Ed data urodzenia
-        R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_urodzenia", DateTime.Parse(edData_urodzenia.Text))
-        'Ed miejsce urodzenia
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Miejsce_urodzenia", edMiejsce_urodzenia.Text)
-        'Ed NIP
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "NIP", edNIP.Text)
+        Try
+            'Cb Plec
+            R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "Plec", cbPlec.SelectedIndex)
+            'Ed drugie imie
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Drugie_imie", edDrugie_imie.Text)
+            'Ed nazwisko rodowe
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Nazwisko_rodowe", edNazwisko_rodowe.Text)
+            'Ed imie ojca
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Imie_ojca", edImie_ojca.Text)
+            'Ed imie matki
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Imie_matki", edImie_matki.Text)
+            'Ed nazw. rodowe matki
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Nazwisko_rodowe_matki", edNazwisko_rodowe_matki.Text)
+            'Ed data urodzenia
+            R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_urodzenia", DateTime.Parse(edData_urodzenia.Text))
+            'Ed miejsce urodzenia
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Miejsce_urodzenia", edMiejsce_urodzenia.Text)
+            'Ed NIP
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "NIP", edNIP.Text)
 
-        'Ed PESEL
-        If R2PAPI.SetTableFieldAsString(DanePersonalneT, "PESEL", edPESEL.Text) = False Then
+            'Ed PESEL
+            If R2PAPI.SetTableFieldAsString(DanePersonalneT, "PESEL", edPESEL.Text) = False Then
 
-            ' PESEL is the only setter whose result is checked. Cancelling drops the values
-            ' already set in this edit, so no partial record stays pending.
-            R2PAPI.GetLastError(pca)
-            MessageBox.Show(pca.ToString())
+                ' PESEL is the only setter whose result is checked. Cancelling drops the values
+                ' already set in this edit, so no partial record stays pending.
+                R2PAPI.GetLastError(pca)
+                MessageBox.Show(pca.ToString())
+                R2PAPI.TableCancel(DanePersonalneT)
+                Exit Sub
+            End If
+
+            'Ed Seria i nr DO
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Seria_i_nr_DO", edSeria_i_nr_DO.Text)
+            'Ed Organ wydajacy DO
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Organ_wydajacy_DO", edOrgan_wydajacy_DO.Text)
+            'Ed Paszport 
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Paszport", edPaszport.Text)
+            'Ed Narodowosc
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Narodowosc", edNarodowosc.Text)
+            'Ed Obywatelstwo
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Obywatelstwo", edObywatelstwo.Text)
+            'Cb Stan cywilny
+            R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "Stan_cywilny", cbStan_cywilny.SelectedIndex)
+            'Cb Cudzoziemiec
+            R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "Cudzoziemiec", cbCudzoziemiec.SelectedIndex)
+            'Ed Numer dokumentu lub NIP
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "NrDokNIP", edNrDokNIP.Text)
+            'Cb Rodzaj dokumentu
+            R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "RodzajDok", cbRodzajDok.SelectedIndex)
+            'Mm Uwagi
+            R2PAPI.SetTableFieldAsString(DanePersonalneT, "Uwagi", mmUwagi.Text)
+            'Cb Zgoda na przetwarzanie danych osobowych
+            R2PAPI.SetTableFieldAsBoolean(DanePersonalneT, "ZgodaPrzetwDanych", cbZgodaPrzetwDanych.Checked)
+            'Cb Zgoda na przetwarzanie danych osobowych w celach marketingowych
+            R2PAPI.SetTableFieldAsBoolean(DanePersonalneT, "ZgodaPrzetwDanychMarket", cbZgodaPrzetwDanychMarket.Checked)
+
+            'Data wydania DO
+            R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wyd_DO", DateTime.Parse(edData_wyd_DO.Text))
+            'Data waznosci DO
+            R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wazn_DO", DateTime.Parse(edData_wazn_DO.Text))
+            'Data wydania paszport
+            R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wyd_P", DateTime.Parse(edData_wyd_P.Text))
+            'Data waznosci paszport
+            R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wazn_p", DateTime.Parse(edData_wazn_p.Text))
+        Catch ex As FormatException
+            ' Empty or unparsable date text: the edit is cancelled, so no partial record stays
+            ' pending.
+            MessageBox.Show(ex.Message)
             R2PAPI.TableCancel(DanePersonalneT)
             Exit Sub
-        End If
-
-        'Ed Seria i nr DO
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Seria_i_nr_DO", edSeria_i_nr_DO.Text)
-        'Ed Organ wydajacy DO
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Organ_wydajacy_DO", edOrgan_wydajacy_DO.Text)
-        'Ed Paszport 
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Paszport", edPaszport.Text)
-        'Ed Narodowosc
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Narodowosc", edNarodowosc.Text)
-        'Ed Obywatelstwo
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Obywatelstwo", edObywatelstwo.Text)
-        'Cb Stan cywilny
-        R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "Stan_cywilny", cbStan_cywilny.SelectedIndex)
-        'Cb Cudzoziemiec
-        R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "Cudzoziemiec", cbCudzoziemiec.SelectedIndex)
-        'Ed Numer dokumentu lub NIP
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "NrDokNIP", edNrDokNIP.Text)
-        'Cb Rodzaj dokumentu
-        R2PAPI.SetTableFieldAsInteger(DanePersonalneT, "RodzajDok", cbRodzajDok.SelectedIndex)
-        'Mm Uwagi
-        R2PAPI.SetTableFieldAsString(DanePersonalneT, "Uwagi", mmUwagi.Text)
-        'Cb Zgoda na przetwarzanie danych osobowych
-        R2PAPI.SetTableFieldAsBoolean(DanePersonalneT, "ZgodaPrzetwDanych", cbZgodaPrzetwDanych.Checked)
-        'Cb Zgoda na przetwarzanie danych osobowych w celach marketingowych
-        R2PAPI.SetTableFieldAsBoolean(DanePersonalneT, "ZgodaPrzetwDanychMarket", cbZgodaPrzetwDanychMarket.Checked)
-
-        'Data wydania DO
-        R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wyd_DO", DateTime.Parse(edData_wyd_DO.Text))
-        'Data waznosci DO
-        R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wazn_DO", DateTime.Parse(edData_wazn_DO.Text))
-        'Data wydania paszport
-        R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wyd_P", DateTime.Parse(edData_wyd_P.Text))
-        'Data waznosci paszport
-        R2PAPI.SetTableFieldAsDate(DanePersonalneT, "Data_wazn_p", DateTime.Parse(edData_wazn_p.Text))
+        End Try
 
         ' Dates are written back with DateTime.Parse in the current culture, matching the
-        ' ToShortDateString format used on load. Empty or unparsable date text raises
-        ' FormatException before this point is reached.
+        ' ToShortDateString format used on load. Empty or unparsable date text is refused above.
         If R2PAPI.TablePost(DanePersonalneT) = False Then
             R2PAPI.GetLastError(pca)
             MessageBox.Show(pca.ToString())

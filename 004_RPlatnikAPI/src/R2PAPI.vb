@@ -119,7 +119,7 @@ Friend NotInheritable Class R2PAPI
     End Sub
 
     '================ Dostęp do pól ======================================================================
-    <DllImport(path)> Public Shared Function GetTableFieldName(ByVal Handle As Int32, ByVal DisplName As String, ByVal Value As String) As Boolean
+    <DllImport(path)> Public Shared Function GetTableFieldName(ByVal Handle As Int32, ByVal DisplName As String, ByVal Value As StringBuilder) As Boolean
     End Function
 
     <DllImport(path)> Public Shared Function GetTableFieldAsString(ByVal Handle As Int32, ByVal Name As String, ByVal Value As StringBuilder) As Boolean
@@ -213,7 +213,7 @@ Friend NotInheritable Class R2PAPI
     End Sub
     <DllImport(path)> Public Shared Sub GetDaneXConnectionString(ByVal Value As StringBuilder)
     End Sub
-    <DllImport(path)> Public Shared Sub GetSQLDateFormat(ByVal Value As String)
+    <DllImport(path)> Public Shared Sub GetSQLDateFormat(ByVal Value As StringBuilder)
     End Sub
 
     '=========== Obsluga pliku konfiguracyjnego BINa =========================================================

@@ -55,7 +55,7 @@ Public Class Part004Tests
 
     <Fact>
     Public Sub PersonalData()
-        Dim saved As String = Nothing, refused As String = Nothing, values As String = Nothing
+        Dim saved As String = Nothing, refused As String = Nothing, badDate As String = Nothing, values As String = Nothing
         boxes.Dialogs.Enqueue(
             Sub(d)
                 Assert.Equal("44051401359", Text(d, "edPESEL"))
@@ -73,11 +73,18 @@ Public Class Part004Tests
                 Boxes.Find(d, "edMiejsce_urodzenia").Text = "Gdynia"
                 refused = boxes.Click(d, "ZapiszBtn")
             End Sub)
+        boxes.Dialogs.Enqueue(
+            Sub(d)
+                Boxes.Find(d, "edData_urodzenia").Text = ""
+                badDate = boxes.Click(d, "ZapiszBtn")
+            End Sub)
         boxes.Dialogs.Enqueue(Sub(d) values = Text(d, "edMiejsce_urodzenia") & " " & Text(d, "cbStan_cywilny") & " " & Text(d, "edPESEL"))
         boxes.Click(main, "btnDanePersonalne")
         Assert.Equal("Dane personalne zostały zapisane", saved)
         boxes.Click(main, "btnDanePersonalne")
         Assert.Equal("Nieprawidłowy numer PESEL: 44051401358", refused)
+        boxes.Click(main, "btnDanePersonalne")
+        Assert.Equal(Assert.Throws(Of FormatException)(Function() Date.Parse("")).Message, badDate)
         boxes.Click(main, "btnDanePersonalne")
         Assert.Equal("Wrocław rozwiedziona/rozwiedziony 44051401359", values)
     End Sub
