@@ -56,6 +56,18 @@ namespace RPlatnikAPI
 		}
 
 		/// <summary>
+		/// An empty leave-type text is refused: the message is shown and FinalizeAll runs.
+		/// </summary>
+		bool BrakRodzajuUrlopu()
+		{
+			if (cbRodzajUrlopu.Text != "")
+				return false;
+			MessageBox.Show("Nieprawidłowy rodzaj urlopu");
+			rp.FinalizeAll();
+			return true;
+		}
+
+		/// <summary>
 		/// Every button opens its own session and always calls FinalizeAll, on success and on
 		/// failure alike, so no connection outlives a click.
 		/// </summary>
@@ -109,12 +121,8 @@ namespace RPlatnikAPI
 			// The leave type is the first character of the combo text minus '0', e.g. "3 - urlop
 			// dodatkowy" gives 3. Empty text is refused, and a non-digit first character gives a
 			// value outside 0–3.
-			if (cbRodzajUrlopu.Text == "")
-			{
-				MessageBox.Show("Nieprawidłowy rodzaj urlopu");
-				rp.FinalizeAll();
+			if (BrakRodzajuUrlopu())
 				return;
-			}
 			if (rp.InsertWniosek(edOd.Value, edDo.Value, cbRodzajUrlopu.Text[0] - '0', sb) == false)
 			{
 				MessageBox.Show(sb.ToString());
@@ -141,12 +149,8 @@ namespace RPlatnikAPI
 				return;
 			}
 			// Mode 0 deletes the request that begins on the Od date and ends on the Do date.
-			if (cbRodzajUrlopu.Text == "")
-			{
-				MessageBox.Show("Nieprawidłowy rodzaj urlopu");
-				rp.FinalizeAll();
+			if (BrakRodzajuUrlopu())
 				return;
-			}
 			if (rp.ZmienWniosek(0, edOd.Value, edDo.Value, cbRodzajUrlopu.Text[0] - '0', sb) == false)
 			{
 				MessageBox.Show(sb.ToString());
@@ -173,12 +177,8 @@ namespace RPlatnikAPI
 				return;
 			}
 			// Mode 1 approves. There is no button here for rejection (mode 2).
-			if (cbRodzajUrlopu.Text == "")
-			{
-				MessageBox.Show("Nieprawidłowy rodzaj urlopu");
-				rp.FinalizeAll();
+			if (BrakRodzajuUrlopu())
 				return;
-			}
 			if (rp.ZmienWniosek(1, edOd.Value, edDo.Value, cbRodzajUrlopu.Text[0] - '0', sb) == false)
 			{
 				MessageBox.Show(sb.ToString());

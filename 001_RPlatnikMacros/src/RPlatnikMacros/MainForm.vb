@@ -17,6 +17,18 @@ Public Class MainForm
         edDo.Value = Date.Today
     End Sub
 
+    ''' <summary>
+    ''' The leave type is the first character of the combo text, so "2 - urlop-opieka nad
+    ''' dzieckiem" gives 2. The combo accepts typed text, and text that is empty or does not start
+    ''' with a digit is refused with a message and FinalizeAll. Only single-digit codes can be passed.
+    ''' </summary>
+    Private Function RodzajUrlopu(ByRef Rodzaj As Integer) As Boolean
+        If Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then Return True
+        MessageBox.Show("Nieprawidłowy rodzaj urlopu")
+        rp.FinalizeAll()
+        Return False
+    End Function
+
     Private Sub btnCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheck.Click
         ' The same buffer goes to every call in this handler. Its text is shown whether the call
         ' fails or succeeds.
@@ -66,15 +78,8 @@ Public Class MainForm
             Exit Sub
         End If
 
-        ' The leave type is the first character of the combo text, so "2 - urlop-opieka nad
-        ' dzieckiem" gives 2. The combo accepts typed text, and text that is empty or does not
-        ' start with a digit is refused. Only single-digit codes can be passed.
         Dim Rodzaj As Integer
-        If Not Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then
-            MessageBox.Show("Nieprawidłowy rodzaj urlopu")
-            rp.FinalizeAll()
-            Exit Sub
-        End If
+        If Not RodzajUrlopu(Rodzaj) Then Exit Sub
         If (Not rp.InsertWniosek(edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
             MessageBox.Show(ErrorBuf.ToString)
             rp.FinalizeAll()
@@ -102,11 +107,7 @@ Public Class MainForm
         ' The delete button passes 0 and the accept button passes 1. Otherwise the two handlers
         ' are identical.
         Dim Rodzaj As Integer
-        If Not Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then
-            MessageBox.Show("Nieprawidłowy rodzaj urlopu")
-            rp.FinalizeAll()
-            Exit Sub
-        End If
+        If Not RodzajUrlopu(Rodzaj) Then Exit Sub
         If (Not rp.ZmienWniosek(0, edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
             MessageBox.Show(ErrorBuf.ToString)
             rp.FinalizeAll()
@@ -132,11 +133,7 @@ Public Class MainForm
         End If
 
         Dim Rodzaj As Integer
-        If Not Integer.TryParse(Strings.Left(cbRodzajUrlopu.Text, 1), Rodzaj) Then
-            MessageBox.Show("Nieprawidłowy rodzaj urlopu")
-            rp.FinalizeAll()
-            Exit Sub
-        End If
+        If Not RodzajUrlopu(Rodzaj) Then Exit Sub
         If (Not rp.ZmienWniosek(1, edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
             MessageBox.Show(ErrorBuf.ToString)
             rp.FinalizeAll()
