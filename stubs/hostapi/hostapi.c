@@ -1,9 +1,10 @@
 /*
  * STAND-IN, not the real thing: a small replacement for the payroll program's native library
  * (R2PApi.dll) and for the payroll window around it, which cannot be had here. It is written
- * from the callers in this repository (the R2PAPI classes of parts 001, 003 and 004) and keeps
- * its data in SQLite (dane.db, made from dane.sql in the connected folder). Only the members
- * that a job calls are here; what the payroll window would show is printed as "host: " lines.
+ * from the callers in this repository (the R2PAPI classes of RPlatnikMacros, Import_UI and
+ * RPlatnikAPI) and keeps its data in SQLite (dane.db, made from dane.sql in the connected folder).
+ * Only the members that a job calls are here; what the payroll window would show is printed as
+ * "host: " lines.
  * Settings: HOSTAPI_DRIVE_C (where c:\ points), HOSTAPI_EVENTS and HOSTAPI_LOG (add-on host).
  */
 #define _GNU_SOURCE

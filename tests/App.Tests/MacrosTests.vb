@@ -4,8 +4,8 @@ Imports RPlatnikMacros
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' App's Macros (part 001, Visual Basic, on part 004's R2PAPI) as its MainForm calls it, each test
-''' on a fresh copy of the sample folder.
+''' App's Macros (RPlatnikMacros, Visual Basic, on the R2PAPI of RPlatnikAPI) as its MainForm calls
+''' it, each test on a fresh copy of the sample folder.
 ''' </summary>
 Public Class MacrosTests
     Implements IDisposable

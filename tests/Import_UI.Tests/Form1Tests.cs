@@ -10,7 +10,7 @@ using Xunit;
 namespace Import_UI.Tests
 {
     /// <summary>
-    /// Part 003's add-on as Program starts it: Application.Run on a Form1, the host's events from a
+    /// The add-on as Program starts it: Application.Run on a Form1, the host's events from a
     /// file, its lines read back from the log, each test on a fresh copy of the sample folder.
     /// </summary>
     public class Form1Tests : IDisposable

@@ -8,7 +8,7 @@ using Xunit;
 namespace RPlatnikAPI.Tests
 {
     /// <summary>
-    /// Part 001's C# Macros as MainForm calls it, each test on a fresh copy of the sample folder.
+    /// The C# Macros of RPlatnikMacros as MainForm calls it, each test on a fresh copy of the sample folder.
     /// </summary>
     public class MacrosTests : IDisposable
     {

@@ -10,7 +10,7 @@ Public Class MainForm
     Private pca As New StringBuilder(16384)
 
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' As in part 001, the path is relative to the working directory.
+        ' As in RPlatnikMacros, the path is relative to the working directory.
         edPath.Text = "..\..\..\..\..\BIN\"
     End Sub
 

@@ -1,10 +1,10 @@
 Imports RPlatnikAPI
 
 ''' <summary>
-''' Part 004's program: the main form, and the two dialogs as it opens them, each test on a fresh
+''' The program of RPlatnikAPI: the main form, and the two dialogs as it opens them, each test on a fresh
 ''' copy of the sample folder.
 ''' </summary>
-Public Class Part004Tests
+Public Class MainFormTests
     Implements IDisposable
 
     Private ReadOnly dir As String = Sample.Copy()
