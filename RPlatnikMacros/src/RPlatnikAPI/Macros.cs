@@ -1,8 +1,5 @@
 using System;
-using System.Linq;
 using System.Text;
-
-using RPlatnikAPI;
 
 namespace RPlatnikAPI
 {
@@ -230,9 +227,9 @@ namespace RPlatnikAPI
                 default:
                     return false;
             }
-            DateTime DataOd1, DataOd2, DataDo2, DataDo1;
-            int Rodzaj1, Rodzaj2, Rodzaj3;
-            int Status1, Status2, Status3;
+            DateTime DataDo1, DataOd2, DataDo2;
+            int Rodzaj1, Rodzaj2;
+            int Status1, Status2, NowyStatus;
             KartaUrlopowaT = R2PAPI.OpenTable("KARTA URLOPOWA", false);
             if (R2PAPI.TableLocate(KartaUrlopowaT, "Od", DataOd, false) == false)
             {
@@ -240,33 +237,32 @@ namespace RPlatnikAPI
                 komunikat.Append(pca.ToString());
                 return false;
             }
-            Rodzaj2 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA");
-            DataOd2 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Od");
-            DataDo2 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Do");
-            Status2 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "STATUS");
+            Rodzaj1 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA");
+            DataDo1 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Do");
+            Status1 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "STATUS");
             // When the located row ends before DataDo, the request is treated as continuing in the
             // next row, which must start the day after the located row ends. The two rows are
             // checked together and changed together.
-            if ((DataDo2 < DataDo) && (R2PAPI.TableEOF(KartaUrlopowaT) == false))
+            if ((DataDo1 < DataDo) && (R2PAPI.TableEOF(KartaUrlopowaT) == false))
             {
                 R2PAPI.TableNext(KartaUrlopowaT);
-                Rodzaj3 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA");
-                DataOd1 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Od");
-                DataDo1 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Do");
-                Status3 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "STATUS");
+                Rodzaj2 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA");
+                DataOd2 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Od");
+                DataDo2 = R2PAPI.GetTableFieldAsDate(KartaUrlopowaT, "Do");
+                Status2 = R2PAPI.GetTableFieldAsInteger(KartaUrlopowaT, "STATUS");
                 // Step back so the cursor is again on the first row before any edit or delete.
                 R2PAPI.TablePrior(KartaUrlopowaT);
-                if ((DataOd1 != DataDo2.AddDays(1)) || (DataDo1 != DataDo))
+                if ((DataOd2 != DataDo1.AddDays(1)) || (DataDo2 != DataDo))
                 {
                     komunikat.Append("Podany okres nie pokrywa się o okresem wniosku");
                     return false;
                 }
-                if ((Rodzaj2 != Rodzaj) || (Rodzaj3 != Rodzaj))
+                if ((Rodzaj1 != Rodzaj) || (Rodzaj2 != Rodzaj))
                 {
                     komunikat.Append("Można "+rodz+" tylko wniosek tego samego rodzaju urlopu");
                     return false;
                 }
-                if ((Status2 != 1) || (Status3 != 1))
+                if ((Status1 != 1) || (Status2 != 1))
                 {
                     komunikat.Append("Można " + rodz + " tylko wniosek planowany");
                     return false;
@@ -294,16 +290,16 @@ namespace RPlatnikAPI
                 else
                 {
                     if (Mode == 1)
-                        Status2 = 0; //status 0 > wniosek wykorzystany(innymi słowy zatwierdzony przez kierownika)
+                        NowyStatus = 0; //status 0 > wniosek wykorzystany(innymi słowy zatwierdzony przez kierownika)
                     else
-                        Status2 = 2; //status 2 > wniosek złożony (można również odrzucić - status planowany)
+                        NowyStatus = 2; //status 2 > wniosek złożony (można również odrzucić - status planowany)
                     if (R2PAPI.TableEdit(KartaUrlopowaT) == false)
                     {
                         R2PAPI.GetLastError(pca);
                         komunikat.Append(pca.ToString());
                         return false;
                     }
-                    R2PAPI.SetTableFieldAsInteger(KartaUrlopowaT, "STATUS", Status2);
+                    R2PAPI.SetTableFieldAsInteger(KartaUrlopowaT, "STATUS", NowyStatus);
                     if (R2PAPI.TablePost(KartaUrlopowaT) == false)
                     {
                         R2PAPI.GetLastError(pca);
@@ -320,7 +316,7 @@ namespace RPlatnikAPI
                         komunikat.Append(pca.ToString());
                         return false;
                     }
-                    R2PAPI.SetTableFieldAsInteger(KartaUrlopowaT, "STATUS", Status2);
+                    R2PAPI.SetTableFieldAsInteger(KartaUrlopowaT, "STATUS", NowyStatus);
                     if (R2PAPI.TablePost(KartaUrlopowaT) == false)
                     {
                         R2PAPI.GetLastError(pca);
@@ -332,23 +328,17 @@ namespace RPlatnikAPI
             }
             else
             {
-                // Single-row request: the first-row values stand in for the second row, so the
-                // checks match the two-row branch.
-                Rodzaj3 = Rodzaj2;
-                DataOd1 = DataOd2;
-                DataDo1 = DataDo2;
-                Status3 = Status2;
                 if (DataDo1 != DataDo)
                 {
                     komunikat.Append("Podany okres nie pokrywa się o okresem wniosku");
                     return false;
                 }
-                if (Rodzaj2 != Rodzaj)
+                if (Rodzaj1 != Rodzaj)
                 {
                     komunikat.Append("Można "+rodz+" tylko wniosek tego samego rodzaju urlopu");
                     return false;
                 }
-                if (Status2 != 1)
+                if (Status1 != 1)
                 {
                     komunikat.Append("Można " + rodz + " tylko wniosek planowany");
                     return false;
@@ -365,16 +355,16 @@ namespace RPlatnikAPI
                 else
                 {
                     if (Mode == 1)
-                        Status2 = 0; //status 0 > wniosek wykorzystany(innymi słowy zatwierdzony przez kierownika)
+                        NowyStatus = 0; //status 0 > wniosek wykorzystany(innymi słowy zatwierdzony przez kierownika)
                     else
-                        Status2 = 2; //status 2 > wniosek złożony (można również odrzucić - status planowany)
+                        NowyStatus = 2; //status 2 > wniosek złożony (można również odrzucić - status planowany)
                     if (R2PAPI.TableEdit(KartaUrlopowaT) == false)
                     {
                         R2PAPI.GetLastError(pca);
                         komunikat.Append(pca.ToString());
                         return false;
                     }
-                    R2PAPI.SetTableFieldAsInteger(KartaUrlopowaT, "STATUS", Status2);
+                    R2PAPI.SetTableFieldAsInteger(KartaUrlopowaT, "STATUS", NowyStatus);
                     if (R2PAPI.TablePost(KartaUrlopowaT) == false)
                     {
                         R2PAPI.GetLastError(pca);
