@@ -183,9 +183,9 @@ Public Class Macros
 
     Public Function ZmienWniosek(Mode As Integer, DataOd As Date, DataDo As Date, Rodzaj As Integer, Komunikat As System.Text.StringBuilder) As Boolean
 
-        Dim nDataOd, nDataDo, rdodn, rdon As Date
+        Dim DataDo1, DataOd2, DataDo2 As Date
         Dim wielowniosek As Boolean
-        Dim rddo, rddon, NowyStatus, statuso, statuson As Integer
+        Dim Rodzaj1, Rodzaj2, NowyStatus, Status1, Status2 As Integer
         Dim Wybor, NowyStatusOpis As String
 
         Komunikat.Clear()
@@ -208,45 +208,40 @@ Public Class Macros
             Return False
         End If
 
-        rddo = GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA")
-        nDataOd = GetTableFieldAsDate(KartaUrlopowaT, "Od")
-        nDataDo = GetTableFieldAsDate(KartaUrlopowaT, "Do")
-        statuso = GetTableFieldAsInteger(KartaUrlopowaT, "STATUS")
+        Rodzaj1 = GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA")
+        DataDo1 = GetTableFieldAsDate(KartaUrlopowaT, "Do")
+        Status1 = GetTableFieldAsInteger(KartaUrlopowaT, "STATUS")
 
         ' A request split over two consecutive records is recognised when the located record ends
         ' before DataDo. The next record is read, then the cursor steps back, so later edits and
         ' deletes start on the first part. At most two parts are handled.
-        If (nDataDo < DataDo) And Not TableEOF(KartaUrlopowaT) Then
+        If (DataDo1 < DataDo) And Not TableEOF(KartaUrlopowaT) Then
             TableNext(KartaUrlopowaT)
-            rddon = GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA")
-            rdodn = GetTableFieldAsDate(KartaUrlopowaT, "Od")
-            rdon = GetTableFieldAsDate(KartaUrlopowaT, "Do")
-            statuson = GetTableFieldAsInteger(KartaUrlopowaT, "STATUS")
+            Rodzaj2 = GetTableFieldAsInteger(KartaUrlopowaT, "R_DNIA")
+            DataOd2 = GetTableFieldAsDate(KartaUrlopowaT, "Od")
+            DataDo2 = GetTableFieldAsDate(KartaUrlopowaT, "Do")
+            Status2 = GetTableFieldAsInteger(KartaUrlopowaT, "STATUS")
             TablePrior(KartaUrlopowaT)
             wielowniosek = True
         Else
-            rddon = rddo
-            rdodn = nDataOd
-            rdon = nDataDo
-            statuson = statuso
             wielowniosek = False
         End If
 
         ' DataDo must equal the end of the whole request: the first record's end, or the second's
         ' for a two-part request, whose second record starts the day after the first one ends.
-        If (Not wielowniosek And nDataDo <> DataDo) Or (wielowniosek And (rdon <> DataDo Or rdodn <> nDataDo.AddDays(1))) Then
+        If (Not wielowniosek And DataDo1 <> DataDo) Or (wielowniosek And (DataDo2 <> DataDo Or DataOd2 <> DataDo1.AddDays(1))) Then
             Komunikat.Append("Podany okres nie pokrywa się o okresem wniosku")
             Return False
         End If
 
-        If (rddo <> Rodzaj) Or (wielowniosek And rddon <> Rodzaj) Then
+        If (Rodzaj1 <> Rodzaj) Or (wielowniosek And Rodzaj2 <> Rodzaj) Then
             Komunikat.Append("Można " & Wybor & " tylko wniosek tego samego rodzaju urlopu")
             Return False
         End If
 
         ' STATUS 1 marks a planned request, set by InsertWniosek. Only planned requests may be
         ' deleted, accepted or rejected.
-        If (statuso <> 1) Or (wielowniosek And statuson <> 1) Then
+        If (Status1 <> 1) Or (wielowniosek And Status2 <> 1) Then
             Komunikat.Append("Można " & Wybor & " tylko wniosek planowany")
             Return False
         End If
