@@ -353,17 +353,16 @@ namespace RPlatnikAPI
 
         public static DateTime GetTableFieldAsDate(int Handle, String Name)
         {
-            double D = _GetTableFieldAsDate(Handle, Name);
             // FromOADate throws ArgumentException when the value is outside the OLE date range.
             // Examples: 0 gives 1899-12-30 00:00, and 2.25 gives 1900-01-01 06:00.
-            return (DateTime.FromOADate(D));
+            return DateTime.FromOADate(_GetTableFieldAsDate(Handle, Name));
         }
 
         public static bool SetTableFieldAsDate(int Handle, String Name, DateTime Value)
         {
             // ToOADate ignores Value.Kind, so local and UTC times are sent unchanged. For example,
             // 1900-01-01 06:00 becomes 2.25.
-            return (_SetTableFieldAsDate(Handle, Name, Value.ToOADate()));
+            return _SetTableFieldAsDate(Handle, Name, Value.ToOADate());
         }
 
         public static bool GetTableFieldStrings(int Handle, String Name, StringBuilder Value)
