@@ -23,7 +23,6 @@ namespace Import_UI
 
         public string line;
         public string line_part;
-        public int i;
         public int k;
         public int n;
         public string identyfikator;
@@ -99,13 +98,13 @@ namespace Import_UI
                                     line = line.Remove(0, k + 1);
                                     switch (n)
                                     {
-                                        case 0: identyfikator = String.Copy(line_part); break;
-                                        case 1: data_umowy = String.Copy(line_part); break;
-                                        case 2: data_rozp = String.Copy(line_part); break;
-                                        case 3: data_zak = String.Copy(line_part); break;
-                                        case 4: numer = String.Copy(line_part); break;
-                                        case 5: opis = String.Copy(line_part); break;
-                                        case 6: stawka = String.Copy(line_part); break;
+                                        case 0: identyfikator = line_part; break;
+                                        case 1: data_umowy = line_part; break;
+                                        case 2: data_rozp = line_part; break;
+                                        case 3: data_zak = line_part; break;
+                                        case 4: numer = line_part; break;
+                                        case 5: opis = line_part; break;
+                                        case 6: stawka = line_part; break;
                                     }
                                 }
                                 // A contract is added only for a known employee and only when its
@@ -158,9 +157,9 @@ namespace Import_UI
                                     line = line.Remove(0, k + 1);
                                     switch (n)
                                     {
-                                        case 0: numer2 = String.Copy(line_part); break;
-                                        case 1: ile = String.Copy(line_part); break;
-                                        case 2: _tag = String.Copy(line_part); break;
+                                        case 0: numer2 = line_part; break;
+                                        case 1: ile = line_part; break;
+                                        case 2: _tag = line_part; break;
                                     }
                                 }
                                 // An instalment line is checked against the contract row the table
