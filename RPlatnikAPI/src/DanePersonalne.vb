@@ -50,22 +50,22 @@ Public Class DanePersonalne
         R2PAPI.GetTableFieldStrings(DanePersonalneT, "Plec", pca)
         ' The list comes back as one string with items separated by Chr(13). The item's position
         ' is what gets stored, so the item order must match the integer codes in the field.
-        cbPlec.Items.AddRange(pca.ToString().Split(Chr(13)))
+        cbPlec.Items.AddRange(pca.ToString().Split(ControlChars.Cr))
 
         'Cb Stan_cywilny 
         R2PAPI.GetTableFieldStrings(DanePersonalneT, "Stan_cywilny", pca)
         ' Like Plec, the position of each item is the stored Stan_cywilny value.
-        cbStan_cywilny.Items.AddRange(pca.ToString().Split(Chr(13)))
+        cbStan_cywilny.Items.AddRange(pca.ToString().Split(ControlChars.Cr))
 
         'Cb Cudzoziemiec 
         R2PAPI.GetTableFieldStrings(DanePersonalneT, "Cudzoziemiec", pca)
-        cbCudzoziemiec.Items.AddRange(pca.ToString().Split(Chr(13)))
+        cbCudzoziemiec.Items.AddRange(pca.ToString().Split(ControlChars.Cr))
 
         'Cb Rodzaj dokumemtu
         R2PAPI.GetTableFieldStrings(DanePersonalneT, "RodzajDok", pca)
         ' All four lists must be filled before the SelectedIndex assignments below. An index
         ' beyond the item count raises ArgumentOutOfRangeException.
-        cbRodzajDok.Items.AddRange(pca.ToString().Split(Chr(13)))
+        cbRodzajDok.Items.AddRange(pca.ToString().Split(ControlChars.Cr))
 
 
         'Wypelnienie danych do controls
@@ -245,10 +245,6 @@ Public Class DanePersonalne
 
         ' This message is shown only after TablePost has succeeded.
         MessageBox.Show("Dane personalne zostały zapisane")
-
-        Return
-
-
     End Sub
 
 End Class

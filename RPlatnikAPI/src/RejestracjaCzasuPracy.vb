@@ -62,7 +62,7 @@ Public Class RejestracjaCzasuPracy
         If EcpT = 0 Then
             R2PAPI.GetLastError(pca)
             MessageBox.Show(pca.ToString)
-        ElseIf False = ( _
+        ElseIf Not ( _
             R2PAPI.GetZatrIndParams("ECP") AndAlso _
             R2PAPI.GetZatrIndParams("RemoteRCP")) Then
             MessageBox.Show("Nie jest włączona opcja [] Ewidencja czasu pracy (godziny wejścia/wyjścia) lub [] Rejestracja zdalna (przy firmie lub przy dziale)")
@@ -95,8 +95,7 @@ Public Class RejestracjaCzasuPracy
                 MessageBox.Show(pca.ToString)
             Else
                 R2PAPI.TableInsert(EcpT)
-                Dim x_i_karty As Integer = R2PAPI.GetTableFieldAsInteger(KartaPracyT, "X_I")
-                R2PAPI.SetTableFieldAsInteger(EcpT, "X_I_KARTY", x_i_karty)
+                R2PAPI.SetTableFieldAsInteger(EcpT, "X_I_KARTY", R2PAPI.GetTableFieldAsInteger(KartaPracyT, "X_I"))
                 R2PAPI.SetTableFieldAsInteger(EcpT, "DZIEN", Me.dzien)
                 R2PAPI.SetTableFieldAsDate(EcpT, "GFWE", godzinaFull)
                 ' Legenda: 1 - HARMONOGRAM, 0 - Nadgodziny
@@ -163,8 +162,7 @@ Public Class RejestracjaCzasuPracy
 
                 ' rejestracja wyjscia sluzbowego
                 R2PAPI.TableInsert(EcpT)
-                Dim x_i_karty As Integer = R2PAPI.GetTableFieldAsInteger(KartaPracyT, "X_I")
-                R2PAPI.SetTableFieldAsInteger(EcpT, "X_I_KARTY", x_i_karty)
+                R2PAPI.SetTableFieldAsInteger(EcpT, "X_I_KARTY", R2PAPI.GetTableFieldAsInteger(KartaPracyT, "X_I"))
                 R2PAPI.SetTableFieldAsInteger(EcpT, "DZIEN", Me.dzien)
                 R2PAPI.SetTableFieldAsDate(EcpT, "GFWE", godzinaFull)
                 ' Legenda: 1 - HARMONOGRAM, 0 - Nadgodziny
@@ -203,8 +201,7 @@ Public Class RejestracjaCzasuPracy
 
                 ' rejestracja powrotu sluzbowgo
                 R2PAPI.TableInsert(EcpT)
-                Dim x_i_karty As Integer = R2PAPI.GetTableFieldAsInteger(KartaPracyT, "X_I")
-                R2PAPI.SetTableFieldAsInteger(EcpT, "X_I_KARTY", x_i_karty)
+                R2PAPI.SetTableFieldAsInteger(EcpT, "X_I_KARTY", R2PAPI.GetTableFieldAsInteger(KartaPracyT, "X_I"))
                 R2PAPI.SetTableFieldAsInteger(EcpT, "DZIEN", Me.dzien)
                 R2PAPI.SetTableFieldAsDate(EcpT, "GFWE", godzinaFull)
                 ' Legenda: 1 - HARMONOGRAM, 0 - Nadgodziny
