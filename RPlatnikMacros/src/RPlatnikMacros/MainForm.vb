@@ -32,74 +32,74 @@ Public Class MainForm
     Private Sub btnCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheck.Click
         ' The same buffer goes to every call in this handler. Its text is shown whether the call
         ' fails or succeeds.
-        Dim ErrorBuf As New System.Text.StringBuilder(16384)
+        Dim Komunikat As New System.Text.StringBuilder(16384)
 
         If (Not rp.InitializeAll(edPath.Text, edUserName.Text, edUserPassword.Text, _
-                                 edNrFirmy.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+                                 edNrFirmy.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             ' FinalizeAll runs even when InitializeAll returned False.
             rp.FinalizeAll()
         Else
-            MessageBox.Show(ErrorBuf.ToString)
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         End If
     End Sub
 
     Private Sub btnLocate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLocate.Click
-        Dim ErrorBuf As New System.Text.StringBuilder(16384)
+        Dim Komunikat As New System.Text.StringBuilder(16384)
 
         If (Not rp.InitializeAll(edPath.Text, edUserName.Text, edUserPassword.Text, _
-                                 edNrFirmy.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+                                 edNrFirmy.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
-        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         Else
-            MessageBox.Show(ErrorBuf.ToString)
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         End If
     End Sub
 
     Private Sub btnInsertWniosek_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertWniosek.Click
-        Dim ErrorBuf As New System.Text.StringBuilder(16384)
+        Dim Komunikat As New System.Text.StringBuilder(16384)
 
         If (Not rp.InitializeAll(edPath.Text, edUserName.Text, edUserPassword.Text, _
-                                         edNrFirmy.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+                                         edNrFirmy.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
-        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
 
         Dim Rodzaj As Integer
         If Not RodzajUrlopu(Rodzaj) Then Exit Sub
-        If (Not rp.InsertWniosek(edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.InsertWniosek(edOd.Value, edDo.Value, Rodzaj, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         Else
-            MessageBox.Show(ErrorBuf.ToString)
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         End If
     End Sub
 
     Private Sub btnDeleteWniosek_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteWniosek.Click
-        Dim ErrorBuf As New System.Text.StringBuilder(16384)
+        Dim Komunikat As New System.Text.StringBuilder(16384)
 
         If (Not rp.InitializeAll(edPath.Text, edUserName.Text, edUserPassword.Text, _
-                                         edNrFirmy.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+                                         edNrFirmy.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
-        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
@@ -108,37 +108,37 @@ Public Class MainForm
         ' are identical.
         Dim Rodzaj As Integer
         If Not RodzajUrlopu(Rodzaj) Then Exit Sub
-        If (Not rp.ZmienWniosek(0, edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.ZmienWniosek(0, edOd.Value, edDo.Value, Rodzaj, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         Else
-            MessageBox.Show(ErrorBuf.ToString)
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         End If
     End Sub
 
     Private Sub btnAcceptWniosek_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAcceptWniosek.Click
-        Dim ErrorBuf As New System.Text.StringBuilder(16384)
+        Dim Komunikat As New System.Text.StringBuilder(16384)
 
         If (Not rp.InitializeAll(edPath.Text, edUserName.Text, edUserPassword.Text, _
-                                         edNrFirmy.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+                                         edNrFirmy.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
-        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.LocatePrac(edNazwisko.Text, edImie.Text, edIdentyfikator.Text, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
             Exit Sub
         End If
 
         Dim Rodzaj As Integer
         If Not RodzajUrlopu(Rodzaj) Then Exit Sub
-        If (Not rp.ZmienWniosek(1, edOd.Value, edDo.Value, Rodzaj, ErrorBuf)) Then
-            MessageBox.Show(ErrorBuf.ToString)
+        If (Not rp.ZmienWniosek(1, edOd.Value, edDo.Value, Rodzaj, Komunikat)) Then
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         Else
-            MessageBox.Show(ErrorBuf.ToString)
+            MessageBox.Show(Komunikat.ToString)
             rp.FinalizeAll()
         End If
     End Sub
